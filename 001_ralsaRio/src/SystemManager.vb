@@ -194,7 +194,7 @@ Public Class SystemManager
 
     End Function
 
-    Public Function StartDosProcess(ByVal ProgramName As String, ByVal WorkingPath As String, ByVal myWindow) As Boolean
+    Public Function StartDosProcess(ByVal ProgramName As String, ByVal WorkingPath As String, ByVal myWindow As Object) As Boolean
 
 
         Dim process As New System.Diagnostics.Process()

@@ -224,6 +224,7 @@ Partial Public Class Manager
         btnGo.Enabled = True
         btnCancel.ForeColor = colorRed
         btnCancel.Enabled = True
+        checkExt.Visible = True
         boxBar.Visible = True
         boxKit.Visible = True
         boxTeams.Visible = True
@@ -263,6 +264,8 @@ Partial Public Class Manager
                 myFifaFSWorker2.FifaPath = myFifaManager.GamePath
                 myFifaFSWorker2.CurrentBigFile = "data" + BigFile.ToString
                 myFifaFSWorker2.WorkingFile = BigFileRelativePath
+                ' The edited kit is written first, as in the loose-file branch below.
+                myKit.RX3File.Write(myFifaManager.ServicePath + "\WorkKit.Rx3")
                 myFifaFSWorker2.ImportFile(myFifaManager.ServicePath + "\WorkKit.Rx3", True)
             Else
                 ' Se invece si vuole generare un nuovo file:

@@ -474,37 +474,37 @@ Partial Public Class Manager
         Informer.Show()
     End Sub
 
-    Private Sub mnuDxExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDExit.Click
+    Private Sub mnuDxExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDExit.Click, mnuDxIMGExit.Click
         Me.Cursor = Cursors.WaitCursor
         ChiudiApplicazione()
     End Sub
 
-    Private Sub mnuDxLinksFMania_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDLinksFMania.Click
+    Private Sub mnuDxLinksFMania_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDLinksFMania.Click, mnuDxIMGLinksFMania.Click
         Dim myShell As New SystemManager
         myShell.ShowWebPage("http://www.fifamania.it/")
     End Sub
 
-    Private Sub mnuDxLinksFManiaForum_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDLinksFManiaForum.Click
+    Private Sub mnuDxLinksFManiaForum_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDLinksFManiaForum.Click, mnuDxIMGLinksFManiaForum.Click
         Dim myShell As New SystemManager
         myShell.ShowWebPage("http://italia.soccergaming.com/forum/index.php?showforum=163")
     End Sub
 
-    Private Sub mnuDxLinksFifaMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDLinksFifaMaster.Click
+    Private Sub mnuDxLinksFifaMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDLinksFifaMaster.Click, mnuDxIMGLinksFifaMaster.Click
         Dim myShell As New SystemManager
         myShell.ShowWebPage("http://www.fifa-master.com/")
     End Sub
 
-    Private Sub mnuDxLinksFifasoccer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDLinksFifasoccer.Click
+    Private Sub mnuDxLinksFifasoccer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDLinksFifasoccer.Click, mnuDxIMGLinksFifasoccer.Click
         Dim myShell As New SystemManager
         myShell.ShowWebPage("http://www.fifasoccer.ru/en")
     End Sub
 
-    Private Sub mnuDxLinksRSSSF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDLinksRSSSF.Click
+    Private Sub mnuDxLinksRSSSF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDLinksRSSSF.Click, mnuDxIMGLinksRSSSF.Click
         Dim myShell As New SystemManager
         myShell.ShowWebPage("http://www.rsssf.com/nersssf.html")
     End Sub
 
-    Private Sub mnuDxLinksSGForum_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDLinksSGForum.Click
+    Private Sub mnuDxLinksSGForum_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDxSTDLinksSGForum.Click, mnuDxIMGLinksSGForum.Click
         Dim myShell As New SystemManager
         myShell.ShowWebPage("http://www.soccergaming.com/forums/forumdisplay.php?f=239")
     End Sub
