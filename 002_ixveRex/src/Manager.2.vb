@@ -175,6 +175,8 @@ Partial Public Class Manager
     ''' </summary>
     Private Sub EseguiFase(ByVal Fase As Threading.ThreadStart)
         snMultiThreadsRunning = True
+        ' The phase writes the labels from its thread before the animation threads turn the check off.
+        Control.CheckForIllegalCrossThreadCalls = False
         Dim trdFase As New Threading.Thread(Fase)
         trdFase.IsBackground = False
         trdFase.Start()
@@ -192,6 +194,9 @@ Partial Public Class Manager
         Do Until snBarActive = False And snFlashingActive = False
             Application.DoEvents()
         Loop
+        ' Their last line sets the check again, after the flags: the next phase starts after it.
+        trdFlash.Join()
+        trdBar.Join()
     End Sub
 #End Region
 
