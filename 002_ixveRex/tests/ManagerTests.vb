@@ -50,14 +50,14 @@ Public Class ManagerTests
     Public Sub PatchInOverwriteModePutsTheEditedKitIntoTheArchive()
         Using form As Manager = StartManager()
             Find(Of CheckBox)(form, "checkExt").Checked = False
-            form.CaricaFileKit(Png(New Size(1024, 1024), Color.Blue))
+            form.CaricaFileKit(Png(New Size(1024, 1024), Color.Green))
             Click(form, "btnGo")
             Dim worker As New FifaFSWorker With {.FifaPath = GameFolder, .ProgramPath = Folder, .CurrentBigFile = "data0", .WorkingFile = "data/sceneassets/kit/kit_111_0_0.rx3"}
             Dim extracted As String = Path.Combine(Folder, "extracted.rx3")
             worker.ExtractFileAs(extracted)
             worker.DecompressFile(extracted)
             Assert.Equal(form.myKit.RX3File.DataStream.ToArray, File.ReadAllBytes(extracted))
-            Assert.Equal(Color.Blue.ToArgb, Pixel(Kit(extracted), 1).ToArgb)
+            Assert.Equal(Color.Green.ToArgb, Pixel(Kit(extracted), 1).ToArgb)
             Assert.False(File.Exists(Path.Combine(GameFolder, "Game/data/sceneassets/kit/kit_111_0_0.rx3")))
             Assert.Contains(File.ReadAllLines(Path.Combine(GameFolder, "Game/data0.bh")), Function(line) line.StartsWith("data/sceneassets/kit/kit_111_0_0.rx3"))
         End Using

@@ -84,6 +84,9 @@ Public Module StandIns
         Run("cp", "-a """ & Template & """ """ & GameFolder & """")
         ' The code names the folder both Game and game; MONO_IOMAP does not map the case of a folder.
         Run("ln", "-s Game """ & Path.Combine(GameFolder, "game") & """")
+        For Each name As String In Directory.GetFiles(PatchFiles, "Work*")
+            File.Delete(name)
+        Next
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
         ' Mono starts a program with the cross-thread check off; a PATCH of an earlier test may have turned it on.
         Control.CheckForIllegalCrossThreadCalls = False
