@@ -55,21 +55,9 @@ Partial Public Class Manager
         CreaToolTips()
     End Sub
 
-    Private Sub btnFullShirt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFullShirt.Click
-        If snMapMode = True Then
-            myTexturetoFullView = "ShirtMap"
-        Else
-            myTexturetoFullView = "Shirt"
-        End If
-        Viewer.Show()
-    End Sub
-
-    Private Sub btnFullShort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFullShort.Click
-        If snMapMode = True Then
-            myTexturetoFullView = "ShortMap"
-        Else
-            myTexturetoFullView = "Short"
-        End If
+    Private Sub btnFull_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFullShirt.Click, btnFullShort.Click
+        ' Shirt, Short, ShirtMap or ShortMap, as the Viewer reads it.
+        myTexturetoFullView = If(sender Is btnFullShirt, "Shirt", "Short") & If(snMapMode, "Map", "")
         Viewer.Show()
     End Sub
 

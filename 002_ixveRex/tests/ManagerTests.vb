@@ -85,6 +85,40 @@ Public Class ManagerTests
     End Sub
 
     <Fact>
+    Public Sub TheModeButtonsSwitchToMapsAndToManualLoading()
+        Using form As Manager = StartManager()
+            Click(form, "btnMode")
+            Assert.Equal("KITS", Find(Of i68Ars11.i68BevelButton)(form, "btnMode").Caption)
+            Assert.Equal(form.myKit.SizeShirtMap, Find(Of PictureBox)(form, "imgShirt").Image.Size)
+            Assert.Equal(form.myKit.SizeShortMap, Find(Of PictureBox)(form, "imgShort").Image.Size)
+
+            Click(form, "btnAutomate")
+            Assert.Equal("AUTO", Find(Of i68Ars11.i68BevelButton)(form, "btnAutomate").Caption)
+            form.CaricaFileKit(Png(form.myKit.SizeShirt, Color.Blue, "City_Away.png"))
+            Assert.Equal("World XI", Teams(form).SelectedItem)
+            Assert.Equal(Color.Blue.ToArgb, Pixel(form.myKit.RX3File, 1).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaveWritesTheFiveTexturesBesideAPngName()
+        Using form As Manager = StartManager()
+            form.CaricaFileKit(Png(form.myKit.SizeShortMap, Color.Magenta))
+            Dim folder As String = Path.GetDirectoryName(Png(New Size(1, 1), Color.Red))
+            form.SalvaKit(Path.Combine(folder, "kit.png"))
+            Dim names As String() = {"Logo", "Shirt", "ShirtMap", "Short", "ShortMap"}
+            For counter As Integer = 0 To 4
+                Using image As New Bitmap(Path.Combine(folder, "kit" & names(counter) & ".png"))
+                    Assert.Equal(New Size(form.myKit.RX3File.TextureList(counter).Width, form.myKit.RX3File.TextureList(counter).Height), image.Size)
+                End Using
+            Next
+            Using image As New Bitmap(Path.Combine(folder, "kitShortMap.png"))
+                Assert.Equal(Color.Magenta.ToArgb, image.GetPixel(5, 5).ToArgb)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub IndividuaKitTakesTheKitTypeThenTheTeamByNameOrByID()
         Using form As Manager = StartManager()
             form.IndividuaKit(Png(New Size(8, 8), Color.Red, "City_Away.png"))
