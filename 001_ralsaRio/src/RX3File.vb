@@ -7,7 +7,7 @@ Imports System.IO
 ''' down. Sections of other types are kept as they are.
 ''' </summary>
 Public Class RX3File
-    Public Const SectionTexture As UInteger = 1
+    Private Const SectionTexture As UInteger = 1
 
     Public Property FileName As String
     ''' <summary>The whole file in memory, so no file stays open while a kit is loaded.</summary>
