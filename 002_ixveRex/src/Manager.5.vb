@@ -384,7 +384,7 @@ Partial Public Class Manager
         Loop
 
         ' Turns the check back on only if the bar thread has already ended. While that thread
-        ' still runs, it keeps writing pbOperation and needs the check off.
+        ' still runs, the check stays as it is.
         If trdBar IsNot Nothing AndAlso trdBar.IsAlive = False Then Control.CheckForIllegalCrossThreadCalls = True
     End Sub
 
@@ -406,13 +406,13 @@ Partial Public Class Manager
             If nValoreBarra < Me.nBarStepMinimum Then
                 ' Value must stay within pbOperation.Minimum..Maximum or the ProgressBar throws,
                 ' so nBarStepMinimum and nBarStepMaximum have to lie inside that range.
-                pbOperation.Value = nBarStepMinimum 'Imposta inizio barra
+                pbOperation.Invoke(Sub() pbOperation.Value = nBarStepMinimum) 'Imposta inizio barra
             ElseIf nValoreBarra >= nBarStepMinimum AndAlso nValoreBarra <= Me.nBarStepMaximum - 1 Then
                 ' Climbs one unit per pass until it equals nBarStepMaximum. From there no branch
                 ' changes it, and the bar holds until the work ends. For example, with minimum 10
                 ' and maximum 80 starting from 0, the first pass jumps to 10 and about 70 passes
                 ' of 10 ms bring it to 80.
-                pbOperation.Value += 1 'Incrementa il valore della barra
+                pbOperation.Invoke(Sub() pbOperation.Value += 1) 'Incrementa il valore della barra
             ElseIf nValoreBarra = pbOperation.Maximum Then
                 'Attende la fine dell'anima delle thread interferente
             End If
@@ -429,8 +429,8 @@ Partial Public Class Manager
                 If nTraguardoMaximum < pbOperation.Maximum Then
                     'Recupera in step unitario il restante percorso da effettuare
                     For i = nTraguardoMaximum To pbOperation.Maximum - 1
-                        pbOperation.Value += 1
-                        pbOperation.Refresh()
+                        pbOperation.Invoke(Sub() pbOperation.Value += 1)
+                        pbOperation.Invoke(Sub() pbOperation.Refresh())
                         Threading.Thread.Sleep(2)
                     Next
                 End If
@@ -438,7 +438,7 @@ Partial Public Class Manager
                 Threading.Thread.Sleep(500)
                 ' Goes back to 0 so the next run starts below nBarStepMinimum and its first pass
                 ' jumps straight to the minimum.
-                pbOperation.Value = 0 'Termina la corsa e resetta la barra
+                pbOperation.Invoke(Sub() pbOperation.Value = 0) 'Termina la corsa e resetta la barra
                 ' Clearing this flag, together with snFlashingActive, releases the wait loop in
                 ' mnuDxRegenerate_Click.
                 snBarActive = False
@@ -542,6 +542,8 @@ Partial Public Class Manager
             ' Set before any thread starts; otherwise the animation loops could see it False on
             ' their first check and stop at once.
             snMultiThreadsRunning = True
+            ' The phase writes the labels from its thread before the flashing thread turns the check off.
+            Control.CheckForIllegalCrossThreadCalls = False
             lnExternalRegenerator = New Threading.Thread(AddressOf Me.AvviaRigenerazione)
             ' A foreground thread, so the process cannot exit while regeneration runs. The
             ' animation threads below are background threads and end with the process.
@@ -578,6 +580,7 @@ Partial Public Class Manager
             ' Set True again because the first phase ended only after it was cleared. New flashing
             ' and bar threads replace the finished ones.
             snMultiThreadsRunning = True
+            Control.CheckForIllegalCrossThreadCalls = False
             lnExternalRemover = New Threading.Thread(AddressOf Me.AvviaRimozioneReferenzeFilesEsterni)
             lnExternalRemover.IsBackground = False
             lnExternalRemover.Start()

@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports ralsaRio
 
 ''' <summary>The Manager form as the program joins it, on the stand-in game.</summary>
@@ -43,6 +44,26 @@ Public Class ManagerTests
             Assert.Contains(index, Function(line) line.StartsWith("data/sceneassets/kit/kit_111_1_0.rx3"))
             Assert.Equal("Installation completed.", Find(Of Label)(form, "lblMain").Text)
             Assert.True(Find(Of CheckBox)(form, "checkExt").Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RegenerateRebuildsTheIndexesThenDropsTheLooseKitsEntry()
+        Using form As Manager = StartManager()
+            Click(form, "btnGo")
+            Dim index As String = Path.Combine(GameFolder, "Game/data0.bh")
+            Dim titles As New List(Of String)
+            Using AnswerMessages(titles)
+                For counter As Integer = 1 To 2
+                    File.WriteAllText(index, "")
+                    CType(form.ContextMenuStrip.Items("mnuDxSTDRegenerate"), ToolStripMenuItem).PerformClick()
+                    Assert.Equal({"Regeneration procedure requested."}, titles)
+                    Assert.Contains(File.ReadAllLines(index), Function(line) line.StartsWith("data/sceneassets/kit/kit_111_1_0.rx3"))
+                    Assert.DoesNotContain(File.ReadAllLines(index), Function(line) line.StartsWith("data/sceneassets/kit/kit_111_0_0.rx3"))
+                    Assert.Equal("Regeneration completed.", Find(Of Label)(form, "lblMain").Text)
+                    titles.Clear()
+                Next
+            End Using
         End Using
     End Sub
 
@@ -136,6 +157,49 @@ Public Class ManagerTests
             Assert.Equal(0, form.myKit.KitID)
             form.IndividuaKit(Png(New Size(8, 8), Color.Red, "home_999.png"))
             Assert.Equal("Harbour", Teams(form).SelectedItem)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FullNamesListTheOfficialNamesAndPickATeamByIt()
+        Using form As Manager = StartManager()
+            Click(form, "lblNames")
+            Assert.Equal({"Athletic Sporting Club", "City United", "Harbour Town", "Rovers Football Club", "World XI All Stars"}, Teams(form).Items.Cast(Of String))
+            Assert.Equal("Short Names", Find(Of Label)(form, "lblNames").Text)
+            Teams(form).SelectedItem = "City United"
+            Assert.Equal(45, form.myKit.TeamID)
+            Assert.Equal(Color.Red.ToArgb, Pixel(form.myKit.RX3File, 1).ToArgb)
+
+            Click(form, "lblNames")
+            Assert.Equal({"Athletic", "City", "Harbour", "Rovers", "World XI"}, Teams(form).Items.Cast(Of String))
+            Assert.Equal("Full Names", Find(Of Label)(form, "lblNames").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FullShowsTheTextureOfTheButtonAndModeUntilEsc()
+        Using form As Manager = StartManager()
+            form.CaricaFileKit(Png(form.myKit.SizeShortMap, Color.Magenta))
+            For Each mode As String In {"KITS", "MAPS"}
+                Click(form, If(mode = "KITS", "btnFullShirt", "btnFullShort"))
+                Dim viewer As Viewer = Application.OpenForms.OfType(Of Viewer).Single
+                Dim image As Bitmap = Find(Of PictureBox)(viewer, "pboxTexture").Image
+                Assert.Equal(If(mode = "KITS", form.myKit.SizeShirt, form.myKit.SizeShortMap), image.Size)
+                Assert.Equal(Pixel(form.myKit.RX3File, If(mode = "KITS", 1, 4)).ToArgb, image.GetPixel(20, 20).ToArgb)
+                GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(viewer, {New KeyEventArgs(Keys.Escape)})
+                Assert.True(viewer.IsDisposed)
+                Click(form, "btnMode")
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheNullLogoMakesTheLogoTransparentAndAPatchInstallsIt()
+        Using form As Manager = StartManager()
+            Click(form, "lblNullLogo")
+            Assert.Equal(0, CInt(Pixel(form.myKit.RX3File, 0).A))
+            Click(form, "btnGo")
+            Assert.Equal(0, CInt(Pixel(Kit(Path.Combine(GameFolder, "Game/data/sceneassets/kit/kit_111_0_0.rx3")), 0).A))
         End Using
     End Sub
 

@@ -22,6 +22,8 @@ Public Module StandIns
         File.WriteAllText(Path.Combine(key, "values.xml"), "<values><value name=""Install Dir"" type=""string"">" & GameFolder & "</value></values>")
         Run("ln", "-sfn """ & Path.Combine(Folder, "PrgData") & """ """ & Link & """")
         AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf CleanUp
+        ' GDI+ opens image files by their literal name, which MONO_IOMAP does not map.
+        Run("cp", """" & Path.Combine(PatchFiles, "NullLogo.png") & """ """ & Application.StartupPath & "\PrgData\PatchFiles\NullLogo.png""")
 
         ' The game: every kit of Teamkits.txt is the default kit, but City's kits have a red shirt.
         Dim redKit As RX3File = Kit(Path.Combine(PatchFiles, "FM.rx3"))
@@ -90,7 +92,9 @@ Public Module StandIns
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
         ' Mono starts a program with the cross-thread check off; a PATCH of an earlier test may have turned it on.
         Control.CheckForIllegalCrossThreadCalls = False
-        Dim form As New Manager
+        ' The program's main form is its default instance, which the Viewer reads.
+        Dim forms As Object = GetType(Manager).Assembly.GetType("ixveRex.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Dim form As Manager = forms.GetType.GetProperty("Manager").GetValue(forms)
         form.Show()
         WaitFor(Function() form.myOperation = "Wait")
         Return form
@@ -104,6 +108,22 @@ Public Module StandIns
         Loop
         Assert.True(condition())
     End Sub
+
+    ''' <summary>
+    ''' While it runs, presses the first button of each message box shown (Yes or OK), on the box's
+    ''' own thread, and keeps the box's title in Titles.
+    ''' </summary>
+    Public Function AnswerMessages(ByVal Titles As List(Of String)) As Windows.Forms.Timer
+        Dim timer As New Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
+        AddHandler timer.Tick, Sub()
+                                   For Each box As i68Ars11.i68MsgBox In Application.OpenForms.OfType(Of i68Ars11.i68MsgBox).Where(Function(b) b.Tag Is Nothing).ToArray
+                                       box.Tag = "answered"
+                                       Titles.Add(box.Text)
+                                       box.BeginInvoke(New MethodInvoker(AddressOf CType(box.AcceptButton, Button).PerformClick))
+                                   Next
+                               End Sub
+        Return timer
+    End Function
 
     Public Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
         Return CType(form.Controls.Find(name, True).Single, T)
