@@ -37,9 +37,9 @@ Public Class FifaFSWorker
             FullBigFileName = FifaPath & "\Game\" & CurrentBigFile & ".big"
             CompressFileName = WorkingFile
 
-            ' Unlike the other methods, this joins WorkingFile whole, so any folders in it stay in
-            ' the path.
-            CompressFileCompleteName = WorkingPath & "\" & WorkingFile
+            ' As in the other methods, only the file-name part of WorkingFile is joined, where
+            ' ExtractFile leaves the file.
+            CompressFileCompleteName = WorkingPath & "\" & System.IO.Path.GetFileName(WorkingFile)
 
 
             CommandLine = "-compress "
@@ -268,9 +268,8 @@ Public Class FifaFSWorker
             Case "Fifa11 Depack All"
 
             Case "Fifa11 Regenerate BH Files"
-                ' CurrentBigFile is passed as given, not built into a path under FifaPath as in
-                ' GenerateBHFile.
-                Works(0) = "-makebh " + Chr(34) + CurrentBigFile + Chr(34)
+                ' The archive path is built under FifaPath as in GenerateBHFile.
+                Works(0) = "-makebh " + Chr(34) + FifaPath + "\Game\" + CurrentBigFile + ".big" + Chr(34)
         End Select
 
         NewProcess = New Process()

@@ -332,6 +332,9 @@ Public Class FifaManager
                 Dim searchpath As String = "Fifa 11"
                 Try
                     For version = 11 To 10 Step -1
+                        ' Each version looks for its own folder name, within GameVersionFor as above.
+                        searchpath = "Fifa " & version.ToString
+                        If GameVersionFor < version Then Continue For
                         If SM.SearchSingleFile("C:\Program Files (x86)\EASports", searchpath) Then
                             GamePath = searchpath
                             GameVersionOn = version

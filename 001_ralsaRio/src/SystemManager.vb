@@ -71,7 +71,7 @@ Public Class SystemManager
                 End If
 
             Catch ex As Exception
-                Debugger.Break()
+                If Debugger.IsAttached Then Debugger.Break()
                 Return False
             End Try
 
@@ -81,10 +81,10 @@ Public Class SystemManager
         For Each subDI In aryDi
 
             Try
-                ChangeAttributes(subDI.FullName)
+                If Not ChangeAttributes(subDI.FullName) Then Return False
 
             Catch ex As Exception
-                Debugger.Break()
+                If Debugger.IsAttached Then Debugger.Break()
                 Return False
             End Try
 
@@ -176,7 +176,7 @@ Public Class SystemManager
 
 
         process.StartInfo.WorkingDirectory = WorkingPath
-        process.StartInfo.Arguments = "/k " & ProgramName
+        process.StartInfo.Arguments = "/c " & ProgramName
 
         '####################
         '### AUSFÜHREN
@@ -205,7 +205,7 @@ Public Class SystemManager
         process.StartInfo.WindowStyle = ProcessWindowStyle.Normal
 
         process.StartInfo.WorkingDirectory = WorkingPath
-        process.StartInfo.Arguments = "/k " & ProgramName
+        process.StartInfo.Arguments = "/c " & ProgramName
 
         '####################
         '### AUSFÜHREN
@@ -380,7 +380,7 @@ Public Class SystemManager
 
                 value = CStr(objParentKey.GetValue(KeyName))
 
-                If (value.EndsWith("\")) Then
+                If value IsNot Nothing AndAlso value.EndsWith("\") Then
                     value = value.Substring(0, value.Length - 1)
                 End If
 
@@ -436,26 +436,31 @@ Public Class SystemManager
     Public Function SearchSingleFolder(ByVal StartingPath As String, ByRef DirName As String) As Boolean
 
         '### CHECK FOLDER
+        Try
 
-        If Not System.IO.Directory.Exists(StartingPath) Then
-            Return False
-        End If
-
-        'FOLDER - Zu allererst suchen
-        For Each strDir As String In System.IO.Directory.GetDirectories(StartingPath)
-            If System.IO.Path.GetFileName(strDir).ToLower = DirName.ToLower Then
-                DirName = strDir
-                Return True
+            If Not System.IO.Directory.Exists(StartingPath) Then
+                Return False
             End If
-        Next strDir
 
-        'FOLDER
-        For Each strDir As String In System.IO.Directory.GetDirectories(StartingPath)
-            If (SearchSingleFolder(strDir, DirName)) Then Return True
+            'FOLDER - Zu allererst suchen
+            For Each strDir As String In System.IO.Directory.GetDirectories(StartingPath)
+                If System.IO.Path.GetFileName(strDir).ToLower = DirName.ToLower Then
+                    DirName = strDir
+                    Return True
+                End If
+            Next strDir
 
-        Next strDir
+            'FOLDER
+            For Each strDir As String In System.IO.Directory.GetDirectories(StartingPath)
+                If (SearchSingleFolder(strDir, DirName)) Then Return True
 
-        Return False
+            Next strDir
+
+            Return False
+
+        Catch ex As Exception
+            Return False
+        End Try
 
     End Function
 

@@ -43,14 +43,14 @@ Public Class TXTFile
         ' "Utf8", is read as ANSI.
         Select Case EncodingSet
             Case "Ansi", "ansi", "ANSI", "PlainText"
-                ReadANSITable()
+                Table = ReadANSITable()
             Case "Unicode", "unicode", "UNICODE", "UTF8", "UTF8Encoding"
-                ReadUnicodeTable()
+                Table = ReadUnicodeTable()
             Case Else
-                ReadANSITable()
+                Table = ReadANSITable()
         End Select
-        ' Only the Table property decides the result; the return values of the readers are not
-        ' used.
+        ' A reader gives Nothing for a missing, empty or unreadable file, so no earlier or half-read
+        ' table is kept.
         If Table IsNot Nothing Then
             Return True
         End If
@@ -96,9 +96,9 @@ Public Class TXTFile
         Dim fieldStart As Integer
         Dim fieldLen As Integer
         Try
-            fs = New StreamReader(Path & "\" & FullName)
+            fs = New StreamReader(Path & "\" & FullName, Encoding.Default)
             line = fs.ReadLine
-            ' An empty file returns Nothing and leaves Table as it was.
+            ' An empty file returns Nothing.
             If line Is Nothing Then
                 Return Nothing
             End If
@@ -119,9 +119,8 @@ Public Class TXTFile
             Next
             rowCount = 0
             ' The first line is already read, and rowCount acts as a flag so the first pass reuses
-            ' it. Peek is checked first, so a file with a single line adds no row and sets no
-            ' column names.
-            While fs.Peek <> -1
+            ' it, also when it is the only line.
+            While rowCount = 0 Or fs.Peek <> -1
                 If rowCount <> 0 Then
                     line = fs.ReadLine
                 End If
@@ -165,6 +164,8 @@ Public Class TXTFile
             fs.Close()
         Catch ex As Exception
             Return Nothing
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
         Return Table
     End Function
@@ -185,8 +186,9 @@ Public Class TXTFile
         Dim fieldStart As Integer
         Dim fieldLen As Integer
         Try
-            ' File handling matches ReadANSITable. This reader differs by replacing escapes and by
-            ' always taking the first line as the header, ignoring HasHeader.
+            ' File handling matches ReadANSITable. This reader differs by reading UTF-8 unless a byte
+            ' order mark says otherwise, by replacing escapes and by always taking the first line as
+            ' the header, ignoring HasHeader.
             fs = New StreamReader(Path & "\" & FullName)
             line = fs.ReadLine
 
@@ -208,7 +210,7 @@ Public Class TXTFile
                 Table.Columns.Add()
             Next
             rowCount = 0
-            While fs.Peek <> -1
+            While rowCount = 0 Or fs.Peek <> -1
                 If rowCount <> 0 Then
                     line = fs.ReadLine
                 End If
@@ -248,6 +250,8 @@ Public Class TXTFile
             fs.Close()
         Catch ex As Exception
             Return Nothing
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
 
         'Return the Read datatable

@@ -54,12 +54,18 @@ Public Class FifaFSWorkerTests
         w.DeleteBHReference()
         Assert.StartsWith("data/x/c.txt" & vbTab, File.ReadAllLines(bh).Single)
         Assert.Equal(2, Listing(w).Length)
+
+        ' The regeneration script rebuilds the index of the archive named by CurrentBigFile.
+        w.ScriptName = "Fifa11 Regenerate BH Files"
+        Assert.True(w.ExecuteWork())
+        Assert.Equal(2, File.ReadAllLines(bh).Length)
     End Sub
 
     <Fact>
     Public Sub CompressesAndDecompressesInPlace()
         Dim folder As String = NewFolder()
-        Dim w As New FifaFSWorker With {.ProgramPath = Folder, .WorkingPath = folder, .WorkingFile = "kit.rx3"}
+        ' WorkingFile is the entry name, folders and all; the file sits flat in WorkingPath, as ExtractFile leaves it.
+        Dim w As New FifaFSWorker With {.ProgramPath = Folder, .WorkingPath = folder, .WorkingFile = "data/sceneassets/kit/kit.rx3"}
         Dim name As String = Path.Combine(folder, "kit.rx3")
         File.WriteAllText(name, "kit data")
         w.CompressFile()

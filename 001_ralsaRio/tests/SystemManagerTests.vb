@@ -22,6 +22,12 @@ Public Class SystemManagerTests
         Assert.False(Manager.SearchSingleFile(root, missing))
         Assert.False(Manager.SearchSingleFile(Path.Combine(root, "none"), missing))
 
+        ' A folder that cannot be listed, even by root here, is passed over.
+        Dim denied As String = NewFolder()
+        Directory.CreateDirectory(Path.Combine(denied, "a"))
+        Process.Start("ln", "-s /proc/1/map_files """ & Path.Combine(denied, "a/map_files") & """").WaitForExit()
+        Assert.False(Manager.SearchSingleFolder(denied, folder))
+
         Dim files As New List(Of String)
         Assert.True(Manager.SearchPathFiles(root, files))
         Assert.Equal({Path.Combine(root, "a/Fifa 11/Game/fifa.exe")}, files)
@@ -73,8 +79,8 @@ Public Class SystemManagerTests
     Public Sub ReadKeyReadsMonosRegistry()
         Assert.Equal(GameFolder, Manager.ReadKey("SOFTWARE\WOW6432NODE\EA SPORTS\FIFA 11", "Install Dir"))
         Assert.Null(Manager.ReadKey("SOFTWARE\EA SPORTS\FIFA 09", "Install Dir"))
-        ' A key without the value answers "False".
-        Assert.Equal("False", Manager.ReadKey("SOFTWARE\WOW6432NODE\EA SPORTS\FIFA 11", "Path"))
+        ' A key without the value answers Nothing, as a missing key does.
+        Assert.Null(Manager.ReadKey("SOFTWARE\WOW6432NODE\EA SPORTS\FIFA 11", "Path"))
     End Sub
 
     <Fact>
@@ -84,8 +90,8 @@ Public Class SystemManagerTests
         Dim tool As Process = Manager.StartWindowsProcess("fifafs-win", "-createbig one.big", folder)
         tool.WaitForExit()
         Assert.True(File.Exists(Path.Combine(folder, "one.big")))
-        ' cmd.exe /k runs the program in the working folder and waits for it.
-        Assert.True(Manager.StartDosProcess("fifafs-win -createbig two.big", folder, True))
+        ' cmd.exe runs the program in the working folder, and the call returns once the shell has ended.
+        Assert.True(Threading.Tasks.Task.Run(Function() Manager.StartDosProcess("fifafs-win -createbig two.big", folder, True)).Wait(30000))
         Assert.True(File.Exists(Path.Combine(folder, "two.big")))
     End Sub
 

@@ -36,14 +36,21 @@ Public Class TXTFileTests
     End Sub
 
     <Fact>
-    Public Sub ALineWithFewerFieldsEndsTheRead()
+    Public Sub ALineWithFewerFieldsFailsTheLoad()
         Dim table As TXTFile = Load(Text.Encoding.Default, "ANSI", True, TXTFile.CharDelimiter.Tab, "a" & vbTab & "b" & vbTab & "c", "1" & vbTab & "2" & vbTab & "3", "4" & vbTab & "5", "6" & vbTab & "7" & vbTab & "8")
-        Assert.True(table.LoadTable())
-        Assert.Equal({"1|2|3"}, Cells(table))
+        Assert.False(table.LoadTable())
+        Assert.Null(table.Table)
 
-        ' A single line gives no row, and an empty file no table.
+        ' A single line is the header or the only row, and an empty file gives no table.
         Assert.Empty(Cells(Load(Text.Encoding.Default, "ANSI", True, TXTFile.CharDelimiter.Tab, "a" & vbTab & "b")))
+        table = Load(Text.Encoding.Default, "ANSI", False, TXTFile.CharDelimiter.Tab, "1" & vbTab & "City")
+        Assert.Equal({"1|City"}, Cells(table))
         Assert.False(Load(Text.Encoding.Default, "ANSI", True, TXTFile.CharDelimiter.Tab, "").LoadTable())
+
+        ' A file that cannot be read after one that could keeps no table.
+        table.FullName = "missing.txt"
+        Assert.False(table.LoadTable())
+        Assert.Null(table.Table)
     End Sub
 
     <Fact>

@@ -158,7 +158,7 @@ Partial Public Class Manager
         NewFilePath = Nothing
         Try
             ' The list shows either short or official names depending on the mode, so both are
-            ' compared. The first match wins. Any exception below is discarded without a message.
+            ' compared. The first match wins. Any exception below is reported as a kit read error.
             For Each currentTeam As FifaTeam In myFifaManager.Teams
                 If currentTeam.ShortName = FindedName Or currentTeam.OfficialName = FindedName Then
                     ' Aggiorno Globals:
@@ -182,7 +182,7 @@ Partial Public Class Manager
                 End If
             Next
         Catch ex As Exception
-
+            MostraMessaggio(60, Path.GetFileName(myKit.FileName))
         End Try
     End Sub
     Private Sub textSearch_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles textSearch.TextChanged

@@ -287,6 +287,7 @@ Partial Public Class Manager
         ' is closed.
         myMsgBox = New i68MsgBox(myDialog, myTitle, myText)
         myMsgBox.ShowDialog()
+        myMsgBox.Dispose()
 
         'Restitisce un valore intero composto così: 6, 7 = Yes, No dello Msgbox
         Return myMsgBox.DialogResult
@@ -353,7 +354,7 @@ Partial Public Class Manager
             ' Any other Architecture value copies nothing, so the FreeImage.dll and SlimDX.dll
             ' already in the startup folder are left as they are.
             Case Else
-                System.Diagnostics.Debugger.Break()
+                If System.Diagnostics.Debugger.IsAttached Then System.Diagnostics.Debugger.Break()
         End Select
     End Sub
 #End Region
@@ -363,13 +364,13 @@ Partial Public Class Manager
 
 #Region " EffettoFlashing"
     Private Sub SimulaEffettoFlashing()
-        ' Turns off the Windows Forms cross-thread check for the whole process, so this thread can
-        ' write lblStatus directly. It stays off until one of the two animation threads sees that
-        ' the other has already finished.
+        ' Turns off the Windows Forms cross-thread check for the whole process, as the phase threads
+        ' write the labels directly; this thread toggles lblStatus on the UI thread. It stays off
+        ' until one of the two animation threads sees that the other has already finished.
         Control.CheckForIllegalCrossThreadCalls = False
 
         Do
-            InvertiFlashing(lblStatus)
+            lblStatus.Invoke(Sub() InvertiFlashing(lblStatus))
 
             ' Each toggle lasts 250 ms, so the label changes state four times a second.
             Threading.Thread.Sleep(250)
@@ -528,6 +529,7 @@ Partial Public Class Manager
             lblStatus.Text = "                           "
             AggiornaSegnalazioniStato()
             AbilitaControlli()
+            Me.Cursor = Cursors.Default
             Exit Sub 'Esce senza azioni
         ElseIf lnMsgbox = DialogResult.Yes Then
             lblMain.Text = "Regeneration in progress     "
@@ -601,7 +603,10 @@ Partial Public Class Manager
             Do Until snBarActive = False And snFlashingActive = False
                 Application.DoEvents()
             Loop
+        End If
 
+        ' The regeneration ends here, with or without the scan.
+        If snRegenerate = True Then
             'Corregge gli eventuali effetti del flashing
             myOperation = "Wait"
             lblMain.Text = "Regeneration completed."

@@ -26,12 +26,12 @@ Public Class Viewer
                 pboxTexture.Image = Manager.CaricaeLiberaImmagineComune(Manager.myFifaManager.ServicePath & "\WorkShort.png")
             Case "ShirtMap"
                 Me.Size = Manager.myKit.SizeShirtMap
-                pboxTexture.Size = Manager.myKit.SizeShirt
+                pboxTexture.Size = Manager.myKit.SizeShirtMap
                 pboxTexture.Image = Manager.CaricaeLiberaImmagineComune(Manager.myFifaManager.ServicePath & "\WorkShirtMap.png")
 
             Case "ShortMap"
                 Me.Size = Manager.myKit.SizeShortMap
-                pboxTexture.Size = Manager.myKit.SizeShort
+                pboxTexture.Size = Manager.myKit.SizeShortMap
                 pboxTexture.Image = Manager.CaricaeLiberaImmagineComune(Manager.myFifaManager.ServicePath & "\WorkShortMap.png")
 
         End Select

@@ -28,6 +28,14 @@ Public Class ManagerTests
             Assert.Equal(45, form.myKit.TeamID)
             Assert.Equal(Color.Red.ToArgb, Pixel(form.myKit.RX3File, 1).ToArgb)
             Assert.Equal(4, Find(Of ComboBox)(form, "cbTypes").Items.Count)
+
+            ' A loose kit that is no RX3 file is reported.
+            File.WriteAllText(Path.Combine(GameFolder, "Game/data/sceneassets/kit/kit_73_0_0.rx3"), "no kit")
+            Dim titles As New List(Of String)
+            Using AnswerMessages(titles)
+                Teams(form).SelectedItem = "Harbour"
+            End Using
+            Assert.Equal({"Error reading kit_73_0_0.rx3."}, titles)
         End Using
     End Sub
 
@@ -185,6 +193,7 @@ Public Class ManagerTests
                 Dim viewer As Viewer = Application.OpenForms.OfType(Of Viewer).Single
                 Dim image As Bitmap = Find(Of PictureBox)(viewer, "pboxTexture").Image
                 Assert.Equal(If(mode = "KITS", form.myKit.SizeShirt, form.myKit.SizeShortMap), image.Size)
+                Assert.Equal(image.Size, Find(Of PictureBox)(viewer, "pboxTexture").Size)
                 Assert.Equal(Pixel(form.myKit.RX3File, If(mode = "KITS", 1, 4)).ToArgb, image.GetPixel(20, 20).ToArgb)
                 GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(viewer, {New KeyEventArgs(Keys.Escape)})
                 Assert.True(viewer.IsDisposed)
