@@ -8,7 +8,7 @@ Public Class SystemManager
 
     Private Declare Function SetParent Lib "user32" (ByVal hWndChild As IntPtr, ByVal hWndNewParent As IntPtr) As Int32
     Private Declare Function MoveWindow Lib "user32" (ByVal hwnd As Int32, ByVal x As Int32, ByVal y As Int32, ByVal nWidth As Int32, ByVal nHeight As Int32, ByVal bRepaint As Int32) As Int32
-    Private Declare Function GetWindow Lib "user32" Alias "GetWindowRect" (ByVal hwnd As IntPtr, ByRef lpRect As Rectangle) As Int32
+    Private Declare Function GetWindowRect Lib "user32" (ByVal hwnd As IntPtr, ByRef lpRect As Rectangle) As Int32
 #End Region
 
 
@@ -224,7 +224,7 @@ Public Class SystemManager
 
         hwnd = process.MainWindowHandle
 
-        Call GetWindow(hwnd, rTemp)
+        Call GetWindowRect(hwnd, rTemp)
 
         rSize.Y = -(myWindow.Height) * 0.08
         rSize.X = -(myWindow.Width) * 0.005
@@ -374,8 +374,6 @@ Public Class SystemManager
 
             objParentKey = Registry.LocalMachine.OpenSubKey(KeyTree)
 
-            Dim subkeyCount As Integer = Registry.LocalMachine.SubKeyCount
-
             If Not objParentKey Is Nothing Then
 
                 value = CStr(objParentKey.GetValue(KeyName))
@@ -388,7 +386,7 @@ Public Class SystemManager
 
             End If
 
-            Return CStr(value)
+            Return value
 
         Catch ex As Exception
 
@@ -528,36 +526,34 @@ Public Class SystemManager
 
             '########################
             '### GET NUMMERN
-            Dim myString As New String(Str.ToCharArray)
-            Dim myHandleInteger As New List(Of Integer)
+            Dim myNumbers As New List(Of Integer)
             Dim strTemp As String = ""
 
-            For Each A As String In myString
-                If Char.IsDigit(CChar(A)) Then
+            For Each A As Char In Str
+                If Char.IsDigit(A) Then
                     strTemp &= A
                 ElseIf strTemp <> "" Then
-                    Dim myResult As Integer = Nothing
-                    Dim Handle = myResult
-                    Integer.TryParse(strTemp, Handle)
-                    myHandleInteger.Add(Handle)
+                    Dim myNumber As Integer
+                    Integer.TryParse(strTemp, myNumber)
+                    myNumbers.Add(myNumber)
                     strTemp = ""
                 End If
             Next
 
             If strTemp <> "" Then
-                Dim lastResult As Integer = Nothing
+                Dim lastResult As Integer
                 Integer.TryParse(strTemp, lastResult)
-                myHandleInteger.Add(lastResult)
+                myNumbers.Add(lastResult)
             End If
 
             '#######################
             '### EINBAU - Aktion ###
             '#######################
-            If myHandleInteger.Count = 0 Then
-                myHandleInteger.Add(0)
+            If myNumbers.Count = 0 Then
+                myNumbers.Add(0)
             End If
 
-            Return myHandleInteger
+            Return myNumbers
 
 
         Catch ex As Exception
