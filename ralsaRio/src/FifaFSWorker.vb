@@ -30,12 +30,7 @@ Public Class FifaFSWorker
         Try
 
             Dim CommandLine As String
-            Dim FullBigFileName As String
-            Dim CompressFileName As String
             Dim CompressFileCompleteName As String
-
-            FullBigFileName = FifaPath & "\Game\" & CurrentBigFile & ".big"
-            CompressFileName = WorkingFile
 
             ' As in the other methods, only the file-name part of WorkingFile is joined, where
             ' ExtractFile leaves the file.
@@ -72,11 +67,9 @@ Public Class FifaFSWorker
 
             Dim CommandLine As String
             Dim FullBigFileName As String
-            Dim FullFileName
 
 
             FullBigFileName = FifaPath & "\Game\" & CurrentBigFile & ".big"
-            FullFileName = WorkingPath + "\" + System.IO.Path.GetFileName(WorkingFile)
 
             CommandLine = "-createbig "
             ' Only the archive path is passed to -createbig.
@@ -168,17 +161,15 @@ Public Class FifaFSWorker
 
             Dim CommandLine As String
             Dim FullBigFileName As String
-            Dim FileToExtract As String
-            Dim ExtractFullPath
+            Dim FileToDelete As String
 
 
             FullBigFileName = FifaPath & "\Game\" & CurrentBigFile & ".big"
-            FileToExtract = WorkingFile
-            ExtractFullPath = WorkingPath + "\" + System.IO.Path.GetFileName(WorkingFile)
+            FileToDelete = WorkingFile
 
             CommandLine = "-del "
             ' Arguments are the archive path, then the entry name as stored in the archive.
-            CommandLine = CommandLine & Chr(34) & FullBigFileName & Chr(34) & " " & Chr(34) & FileToExtract & Chr(34)
+            CommandLine = CommandLine & Chr(34) & FullBigFileName & Chr(34) & " " & Chr(34) & FileToDelete & Chr(34)
 
             Dim NewProcess As New Process()
             NewProcess.StartInfo.FileName = "fifafs-win"
@@ -202,15 +193,15 @@ Public Class FifaFSWorker
 
             Dim CommandLine As String
             Dim FullBigFileName As String
-            Dim FileToExtract As String
+            Dim FileToDelete As String
 
 
             FullBigFileName = FifaPath & "\Game\" & CurrentBigFile & ".big"
-            FileToExtract = WorkingFile
+            FileToDelete = WorkingFile
 
             ' Same argument order as -del, with the archive first and the entry second.
             CommandLine = "-delfrombh "
-            CommandLine = CommandLine & Chr(34) & FullBigFileName & Chr(34) & " " & Chr(34) & FileToExtract & Chr(34)
+            CommandLine = CommandLine & Chr(34) & FullBigFileName & Chr(34) & " " & Chr(34) & FileToDelete & Chr(34)
 
             Dim NewProcess As New Process()
             NewProcess.StartInfo.FileName = "fifafs-win"

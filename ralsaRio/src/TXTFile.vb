@@ -84,7 +84,6 @@ Public Class TXTFile
     ''' combine each of them in one field of the datatable</summary>
     Private Function ReadANSITable() As DataTable
         Dim row As DataRow
-        Dim field As DataColumn
         Dim fieldCount As Integer
         Dim rowCount As Integer
         Dim line As String
@@ -113,7 +112,6 @@ Public Class TXTFile
             Table = New Data.DataTable
             Table.Clear()
             Table.BeginLoadData()
-            field = New DataColumn
             For fieldCount = 0 To FieldCounter - 1
                 Table.Columns.Add()
             Next
@@ -174,7 +172,6 @@ Public Class TXTFile
     ''' combine each of them in one field of the datatable</summary>
     Function ReadUnicodeTable() As DataTable
         Dim row As DataRow
-        Dim field As DataColumn
         Dim fieldCount As Integer
         Dim rowCount As Integer
         Dim line As String
@@ -205,7 +202,6 @@ Public Class TXTFile
             Table = New Data.DataTable
             Table.Clear()
             Table.BeginLoadData()
-            field = New DataColumn
             For fieldCount = 0 To FieldCounter - 1
                 Table.Columns.Add()
             Next
