@@ -11,7 +11,7 @@ Public Class FifaAdboard
     Public Property TeamID As Integer
     Public Property FileName As String
     ''' <summary>
-    ''' Holds an AdboardInstallModes value; the constructor starts it at 0, Standard.
+    ''' Holds an AdboardInstallModes value; the constructor starts it at Standard.
     ''' </summary>
     Public Property InstallMode As Integer
     Public Property Texture As RX3File = New RX3File
@@ -20,15 +20,14 @@ Public Class FifaAdboard
     ''' </summary>
     Public ReadOnly Property Size As Size
         Get
-            Dim dim_ As Size = New Size With {.Height = 1024, .Width = 512}
-            Return dim_
+            Return New Size(512, 1024)
         End Get
 
     End Property
 
     Sub New()
         ID = 0
-        InstallMode = 0
+        InstallMode = AdboardInstallModes.Standard
         FileName = "adboard_1_0.rx3"
     End Sub
 

@@ -17,7 +17,7 @@ Public Class FifaKit
 
 
     Sub New()
-        KitID = 0
+        KitID = KitTypes.Home
     End Sub
 
     ''' <summary>
@@ -26,18 +26,12 @@ Public Class FifaKit
     ''' </summary>
     Public ReadOnly Property SizeLogo As Size
         Get
-            Dim dim_ As Size = New Size
-            dim_.Width = 128
-            dim_.Height = 128
-            Return dim_
+            Return New Size(128, 128)
         End Get
     End Property
     Public ReadOnly Property SizeShirt As Size
         Get
-            Dim dim_ As Size = New Size
-            dim_.Width = 1024
-            dim_.Height = 1024
-            Return dim_
+            Return New Size(1024, 1024)
         End Get
     End Property
     ''' <summary>
@@ -45,18 +39,12 @@ Public Class FifaKit
     ''' </summary>
     Public ReadOnly Property SizeShirtMap As Size
         Get
-            Dim dim_ As Size = New Size
-            dim_.Width = 256
-            dim_.Height = 512
-            Return dim_
+            Return New Size(256, 512)
         End Get
     End Property
     Public ReadOnly Property SizeShort As Size
         Get
-            Dim dim_ As Size = New Size
-            dim_.Width = 1024
-            dim_.Height = 512
-            Return dim_
+            Return New Size(1024, 512)
         End Get
     End Property
     ''' <summary>
@@ -64,10 +52,7 @@ Public Class FifaKit
     ''' </summary>
     Public ReadOnly Property SizeShortMap As Size
         Get
-            Dim dim_ As Size = New Size
-            dim_.Width = 512
-            dim_.Height = 256
-            Return dim_
+            Return New Size(512, 256)
         End Get
     End Property
 End Class
