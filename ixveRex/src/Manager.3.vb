@@ -112,7 +112,7 @@ Partial Public Class Manager
     ''' selecting the same index here, so the kit is not loaded twice. For example, TeamID 1 and
     ''' index 0 give "#data/sceneassets/kit/kit_1_0_0.rx3".
     ''' </summary>
-    Private Sub cbMode_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbTypes.SelectedIndexChanged
+    Private Sub cbTypes_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbTypes.SelectedIndexChanged
         Dim NewFilePath As String
         ' Imposta direttamente la modalità di lavoro:
         If myKit.KitID <> cbTypes.SelectedIndex Then
@@ -240,7 +240,6 @@ Partial Public Class Manager
         lblDescriptor.Refresh()
     End Sub
     Private Sub AvviaInstallazione()
-        Dim myFifaFSWorker As New FifaFSWorker
         Dim BigFile As Integer                      ' Destination Bigfile Number
         Dim BigFileRelativePath As String           ' Relative Path of file To Edit
 
@@ -250,7 +249,7 @@ Partial Public Class Manager
             nBarStepMinimum = 0
             nBarStepMaximum = 100
             If snNeedOverwriteToBigFile = True Then
-                Dim myFifaFSWorker2 As New FifaFSWorker
+                Dim myFifaFSWorker As New FifaFSWorker
 
                 ' Strip the game folder prefix by length only, so the "\game\" versus "\Game\"
                 ' casing does not matter. With GamePath "C:\G", the file
@@ -260,13 +259,13 @@ Partial Public Class Manager
                 BigFile = CercaFile(BigFileRelativePath)
 
                 ' Import File in Mode "Replace" (mandatory)
-                myFifaFSWorker2.ProgramPath = Application.StartupPath + "\PrgData"
-                myFifaFSWorker2.FifaPath = myFifaManager.GamePath
-                myFifaFSWorker2.CurrentBigFile = "data" + BigFile.ToString
-                myFifaFSWorker2.WorkingFile = BigFileRelativePath
+                myFifaFSWorker.ProgramPath = Application.StartupPath + "\PrgData"
+                myFifaFSWorker.FifaPath = myFifaManager.GamePath
+                myFifaFSWorker.CurrentBigFile = "data" + BigFile.ToString
+                myFifaFSWorker.WorkingFile = BigFileRelativePath
                 ' The edited kit is written first, as in the loose-file branch below.
                 myKit.RX3File.Write(myFifaManager.ServicePath + "\WorkKit.Rx3")
-                myFifaFSWorker2.ImportFile(myFifaManager.ServicePath + "\WorkKit.Rx3", True)
+                myFifaFSWorker.ImportFile(myFifaManager.ServicePath + "\WorkKit.Rx3", True)
             Else
                 ' Se invece si vuole generare un nuovo file:
                 myKit.RX3File.Write(myFifaManager.ServicePath + "\WorkKit.Rx3")
@@ -403,7 +402,6 @@ Partial Public Class Manager
                     curFifaFSWorker = New FifaFSWorker
                     curFifaFSWorker.ProgramPath = Application.StartupPath + "\PrgData"
                     curFifaFSWorker.FifaPath = myFifaManager.GamePath
-                    curFifaFSWorker.WorkingFile = tmpRelativePath
                     curFifaFSWorker.CurrentBigFile = "data" + bigfile.ToString
                     curFifaFSWorker.WorkingFile = tmpRelativePath
                     curFifaFSWorker.DeleteBHReference()
@@ -485,7 +483,7 @@ Partial Public Class Manager
         Dim counter As Integer
         If snFullNamesMode = True Then
             lblNames.Text = "Short Names"
-            myFifaManager.GetTeamListfromTeamsEAExportedTable(myFifaManager.ServicePath + "")
+            myFifaManager.GetTeamListfromTeamsEAExportedTable(myFifaManager.ServicePath)
             myFifaManager.GetTeamKits(myFifaManager.ServicePath)
             lboxTeams.Items.Clear()
             For Each currentTeam As FifaTeam In myFifaManager.Teams
@@ -560,7 +558,6 @@ Partial Public Class Manager
     ''' </summary>
     Private Function CercaFile(ByVal FileName As String) As Integer
         Dim curBigFile As Integer
-        Dim myFifaFSWorker As New FifaFSWorker
         Dim myBigfilesource As New TXTFile
         ' The lists are searched in lower case with forward slashes, so callers may pass either
         ' separator.

@@ -73,7 +73,7 @@ Partial Public Class Manager
         ' I Thread si controllano dal Thread Principale e viceversa.
         If bwMaster.IsBusy = True Then
             ' Non chiudere!
-            Dim loMsg = MostraMessaggio(19, "")
+            MostraMessaggio(19, "")
         Else
             ' Fade-out runs in ten steps of opacity: 0.9, 0.8, … 0.0. Refresh forces each step to
             ' paint before the next one.
@@ -341,7 +341,6 @@ Partial Public Class Manager
         ' E' importante identificare subito il kit usando il nome del file passato.
         NomeFile = NomeFile.ToLower           ' Annulla lo strano caso che qualche griqo usi i nomi in maiuscolo su legacy !
 
-        Dim lnID As Integer
         Dim lnScansione As Integer
         Dim lsIDName As String
         Dim lbTemp As String
@@ -377,8 +376,6 @@ Partial Public Class Manager
         Dim arResult As List(Of Integer) = mySystemManager.SearchNumbersintheString(System.IO.Path.GetFileName(NomeFile))
         lbTemp = ""
         For Each item In myFifaManager.Teams
-            lnID = item.ID
-            lsIDName = lnID.ToString
             ' An ID match alone is not enough. The team name for the current mode must equal a
             ' list entry exactly, ignoring case. This only works if lboxTeams holds names in the
             ' same mode as snFullNamesMode.

@@ -293,9 +293,7 @@ Partial Public Class Manager
         Return myMsgBox.DialogResult
     End Function
     Public Sub MostraZipFile(ByVal FileName As String, ByVal FileList As List(Of String))
-        Dim myFileAttivo As Integer
         Dim myFilesDialog As i68BevelListBox
-        myFileAttivo = FileList.Count
         myFilesDialog = New i68BevelListBox(FileName & vbCr & "file content", FileList)
         myFilesDialog.MainColor = Me.BackColor
         myFilesDialog.ShowDialog()
