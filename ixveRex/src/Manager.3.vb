@@ -117,17 +117,17 @@ Partial Public Class Manager
         ' Imposta direttamente la modalità di lavoro:
         If myKit.KitID <> cbTypes.SelectedIndex Then
             Select Case cbTypes.SelectedIndex
-                Case 0
+                Case FifaKit.KitTypes.Home
                     lblDescriptor.Text = "Install as Home Kit"
-                Case 1
+                Case FifaKit.KitTypes.Away
                     lblDescriptor.Text = "Install as Away Kit"
-                Case 2
+                Case FifaKit.KitTypes.Goalie
                     lblDescriptor.Text = "Install as Goalie Kit"
-                Case 3
+                Case FifaKit.KitTypes.Third
                     lblDescriptor.Text = "Install as Third Kit"
-                Case 4
+                Case FifaKit.KitTypes.Alternative
                     lblDescriptor.Text = "Install as Alternative Kit"
-                Case 5
+                Case FifaKit.KitTypes.CreateNew
                     lblDescriptor.Text = "Install as New Kit"
             End Select
             myKit.KitID = cbTypes.SelectedIndex
@@ -447,13 +447,13 @@ Partial Public Class Manager
         cbTypes.Items.Clear()
         For counter = 0 To TypesInBitFormat.Length - 1
             Select Case counter
-                Case 0
+                Case FifaKit.KitTypes.Home
                     If TypesInByteFormat(counter) = "1" Then cbTypes.Items.Add("Home Kit")
-                Case 1
+                Case FifaKit.KitTypes.Away
                     If TypesInByteFormat(counter) = "1" Then cbTypes.Items.Add("Away Kit")
-                Case 2
+                Case FifaKit.KitTypes.Goalie
                     If TypesInByteFormat(counter) = "1" Then cbTypes.Items.Add("Goalie Kit")
-                Case 3
+                Case FifaKit.KitTypes.Third
                     If TypesInByteFormat(counter) = "1" Then cbTypes.Items.Add("Third Kit")
                 Case Else
                     If TypesInByteFormat(counter) = "1" Then cbTypes.Items.Add(counter.ToString + "° Kit")

@@ -42,7 +42,7 @@ Partial Public Class Manager
                     asPath = asPath & "\game\fifa.exe"
                     If File.Exists(asPath) = True Then
                         ' Impostazioni per Fifa 11.
-                        myFifaManager.GameVersionOn = 11
+                        myFifaManager.GameVersionOn = FifaManager.GameVersions.Fifa11
 
                         ' Applica il percorso per il game.
                         ' Salva la cartella selezionata.
@@ -268,7 +268,7 @@ Partial Public Class Manager
 
                 ' Mi segno la lista dei files.
                 Select Case myFifaManager.GameVersionFor
-                    Case Is = 1, 11
+                    Case FifaManager.GameVersions.Fifa11Demo, FifaManager.GameVersions.Fifa11
                         myFSWorker.ProgramPath = Application.StartupPath & "\" & "PrgData"
                         myFSWorker.FifaPath = myFifaManager.GamePath
                         myFSWorker.WorkingPath = myFifaManager.BackupPath
@@ -347,10 +347,10 @@ Partial Public Class Manager
         Dim lnTemp As Integer
 
         ' Test di identificazione in blocco.
-        If InStr(NomeFile, "home") <> 0 Then myKit.KitID = 0
-        If InStr(NomeFile, "away") <> 0 Then myKit.KitID = 1
-        If InStr(NomeFile, "goalie") <> 0 Then myKit.KitID = 2
-        If InStr(NomeFile, "keeper") <> 0 Then myKit.KitID = 2  ' Porero del portiere. Provato nulla osta.
+        If InStr(NomeFile, "home") <> 0 Then myKit.KitID = FifaKit.KitTypes.Home
+        If InStr(NomeFile, "away") <> 0 Then myKit.KitID = FifaKit.KitTypes.Away
+        If InStr(NomeFile, "goalie") <> 0 Then myKit.KitID = FifaKit.KitTypes.Goalie
+        If InStr(NomeFile, "keeper") <> 0 Then myKit.KitID = FifaKit.KitTypes.Goalie  ' Porero del portiere. Provato nulla osta.
 
         ' Proviamo a individuare una squadra partendo dal primo ID se riusciamo allora riusciamo anche ad individuare univocamente la squadra.
         lnScansione = 0
@@ -459,7 +459,7 @@ Partial Public Class Manager
     Private Sub InizializzaSistema()
         ' Imposta alcune parti necessarie del programma.
         If Me.myFifaManager.GameVersionFor > Me.myFifaManager.GameVersionOn Then
-            If Me.myFifaManager.GameVersionOn <> 1 Then
+            If Me.myFifaManager.GameVersionOn <> FifaManager.GameVersions.Fifa11Demo Then
                 ' Riportami l'abitudine di usare la netiquette. Assomigli a HULK.
                 MostraMessaggio(3, "")
                 Application.Exit()

@@ -16,45 +16,45 @@ Partial Public Class Manager
     ''' </summary>
     Public Function MostraMessaggio(ByVal MsgCode As Integer, ByVal InfoString As String)
         Dim myMsgBox As i68MsgBox 'Dichiara oggetto Msgbox
-        Dim myDialog As i68MsgBox.DialogStyle = 0 '# Aggiornare ogni volta allo stesso valore di default del relativo codice
+        Dim myDialog As i68MsgBox.DialogStyle = i68MsgBox.DialogStyle.Information '# Aggiornare ogni volta allo stesso valore di default del relativo codice
         Dim myTitle As String = "" '# Aggiornare ogni volta allo stesso valore di default del relativo codice
         Dim myText As String = "" '# Aggiornare ogni volta allo stesso valore di default del relativo codice
 
         ' Codes with an empty Case (6-9, 16, 17, 51, 65-68, 76-79) and any code not listed keep
-        ' the defaults above: style 0 with an empty title and text.
+        ' the defaults above: style Information with an empty title and text.
         Select Case MsgCode
             'Errori bloccanti 0-9
             Case 0 'Sistema non supportato
-                myDialog = 3
+                myDialog = i68MsgBox.DialogStyle.BlockingError
                 myTitle = "Unsupported SO"
                 myText = "Your OS is not supported:"
                 myText &= vbNewLine & "application can't run."
             Case 1 'Sistema non sicuramente supportato
-                myDialog = 5
+                myDialog = i68MsgBox.DialogStyle.WarningQuestion
                 myTitle = "Unsupported SO"
                 myText = "Application can run, but has not been"
                 myText &= vbNewLine & "tested and operations may fail."
                 myText &= vbNewLine & "Do you want to continue?"
             Case 2 'Directory generico Fifa mancante
-                myDialog = 3
+                myDialog = i68MsgBox.DialogStyle.BlockingError
                 myTitle = "EASport Fifa main files not found."
                 myText = "Any version of the game appears"
                 myText &= vbNewLine & "to be installed on this system:"
                 myText &= vbNewLine & "application can't run."
             Case 3 'Directory Fifa11 mancante
-                myDialog = 3
+                myDialog = i68MsgBox.DialogStyle.BlockingError
                 myTitle = "Unsupported Game Version"
                 myText = "Sorry, but this application support only"
                 myText &= vbNewLine & "FIFA11 NG game versions (demo too)!"
                 myText &= vbNewLine & "Can't run."
             Case 4 'Percorso reimpostabile
-                myDialog = 0
+                myDialog = i68MsgBox.DialogStyle.Information
                 myTitle = "EASport Fifa11 main files not found."
                 myText = "If the game is actually installed"
                 myText &= vbNewLine & "on this system, you have to search"
                 myText &= vbNewLine & "main folder manually!"
             Case 5 'Exe mancante
-                myDialog = 1
+                myDialog = i68MsgBox.DialogStyle.Warning
                 myTitle = "Exe file not found in the given path."
                 myText = "If the game is actually installed"
                 myText &= vbNewLine & "on this system, you have to search"
@@ -62,221 +62,221 @@ Partial Public Class Manager
             Case 6, 7, 8, 9
             'Azioni bloccabili 10-19
             Case 10 'Esc o end cmd
-                myDialog = 5
+                myDialog = i68MsgBox.DialogStyle.WarningQuestion
                 myTitle = "Exit command received."
                 myText = "ESC or END key was pressed:"
                 myText &= vbNewLine & "do you really want to quit application?"
             Case 11 'Abort task
-                myDialog = 5
+                myDialog = i68MsgBox.DialogStyle.WarningQuestion
                 myTitle = "Exit command received."
                 myText = "ESC or END key was pressed:"
                 myText &= vbNewLine & "do you really want to abort operation?"
             Case 12 'Config file mancante
-                myDialog = 5
+                myDialog = i68MsgBox.DialogStyle.WarningQuestion
                 myTitle = "Error loading application."
                 myText = "Configuration file missing or corrupted:"
                 myText &= vbNewLine & "do you want to continue?"
             Case 13 'Download incompleto, chiedere applicazione
-                myDialog = 4
+                myDialog = i68MsgBox.DialogStyle.Question
                 myTitle = "Quit command received."
                 myText = "Job was not completed yet:"
                 myText &= vbNewLine & "do you really want to exit program?"
             Case 14 'Rimozione percorso di lavoro
-                myDialog = 1
+                myDialog = i68MsgBox.DialogStyle.Warning
                 myTitle = "Error removing working path."
                 myText = "Working folder seems to be occuped "
                 myText &= vbNewLine & "by another task. Delete manually or"
                 myText &= vbNewLine & "close open windows before running. "
             Case 15 'Files iniziali mancanti o corrotti (app code perso)
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error loading application."
                 myText = "Some necessary files missing or corrupted:"
                 myText &= vbNewLine & "can't continue."
             Case 16, 17
             Case 18 'chiusura con dati modificati non salvati
-                myDialog = 4
+                myDialog = i68MsgBox.DialogStyle.Question
                 myTitle = "Unsaved data changes."
                 myText = "Exiting application now,"
                 myText &= vbNewLine & "you'll lose your work:"
                 myText &= vbNewLine & "do you want to save changes??"
             Case 19 'Background process in progress
-                myDialog = 1
+                myDialog = i68MsgBox.DialogStyle.Warning
                 myTitle = "Background operation detected."
                 myText = "You can't close application"
                 myText &= vbNewLine & "until the process is terminated!"
             'Errori File I/0 40-59
             Case 40 'Verifica directory di backup
-                myDialog = 7
+                myDialog = i68MsgBox.DialogStyle.QuestionWithCancel
                 myTitle = "Backup directory already present."
                 myText = "Operation will overwrite all existing bakfiles:"
                 myText &= vbNewLine & "press NO button to skip, CANC to abort."
                 myText &= vbNewLine & "Continuing with the backup procedure?"
             Case 41 'Ricevuto resto, chiedi conferma
-                myDialog = 4
+                myDialog = i68MsgBox.DialogStyle.Question
                 myTitle = "Restore command received."
                 myText = "Operation will overwrite your current files:"
                 myText &= vbNewLine & "with the application backup copy."
                 myText &= vbNewLine & "Continuing with the restore procedure?"
             Case 42 'Fallita ricerca file
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Backup directory not found."
                 myText = "If you have already used application without skipping"
                 myText &= vbNewLine & "backup operations, check if you have not "
                 myText &= vbNewLine & "deleted or moved. Can't perform command."
             Case 43 'Inizio regenerazione
-                myDialog = 4
+                myDialog = i68MsgBox.DialogStyle.Question
                 myTitle = "Regeneration procedure requested."
                 myText = "Operation will rebuild all your BH files"
                 myText &= vbNewLine & "fixing game from patching errors and"
                 myText &= vbNewLine & "avoiding most of the crashes, continue?"
             Case 44 'File originale di backup non trovato in regenerazione
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = InfoString & " not found."
                 myText = "Application was unable to find requested file:"
                 myText &= vbNewLine & "you must restore correct .big files set, first."
                 myText &= vbNewLine & "Can't apply patch!"
             Case 45 'Errore in scan iniziale files db
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error detected searching in your .big files"
                 myText = "Application was unable to complete work:"
                 myText &= vbNewLine & "you must restore correct data set, first."
                 myText &= vbNewLine & "Can't apply patch!"
             Case 46 'File originale di backup non trovato in copia
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error detected copying " & InfoString
                 myText = "Application was unable to complete work:"
                 myText &= vbNewLine & "could be an error occurred extracting files."
                 myText &= vbNewLine & "Try to restore correct .big files first."
             Case 47 'File originale di backup non trovato in restore
-                myDialog = 1
+                myDialog = i68MsgBox.DialogStyle.Warning
                 myTitle = "Error detected restoring " & InfoString & "."
                 myText = "If you have already run application"
                 myText &= vbNewLine & "without skipping backup operations, check"
                 myText &= vbNewLine & "if you have not deleted or moved this file."
             Case 48 'Errore in fase di rigenerazione bh finali
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error occured re-importing files."
                 myText = "Application was unable to complete work:"
                 myText &= vbNewLine & "If you experiment problems playing the game"
                 myText &= vbNewLine & "you must supply a correct .big files set."
                 myText &= vbNewLine & "After, retry to run restore procedure."
             Case 49 'Errore in fase di install bh finali
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error importing " & InfoString & "."
                 myText = "Application was unable to complete work."
                 myText &= vbNewLine & "Run restore command, regenerate BH files"
                 myText &= vbNewLine & "and then try to execute program again. "
             Case 50 'Errore in fase di creazione di file big
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error creating new .big file."
                 myText = "A problem occured during I/O operation:"
                 myText &= vbNewLine & "run restore command, regenerate BH files"
                 myText &= vbNewLine & "and then try to execute program again. "
             Case 51
             Case 52 'Eccezione non gestita in operazione con le risorse dell'AIV
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error accessing data."
                 myText = "A problem occured during I/O operation:"
                 myText &= vbNewLine & "could be a generic write-protection error."
                 myText &= vbNewLine & "Verify that the destination directory/files wasn't read only."
             Case 53 'Writing su main directory fallito
-                myDialog = 3
+                myDialog = i68MsgBox.DialogStyle.BlockingError
                 myTitle = "Write test failed."
                 myText = "Fifa main path appears to be read-only."
                 myText &= vbNewLine & "Check file's attributes and make all writable"
                 myText &= vbNewLine & "or application shall not apply any changes."
             Case 54 'Writing su main files fallito
-                myDialog = 3
+                myDialog = i68MsgBox.DialogStyle.BlockingError
                 myTitle = "Write test failed."
                 myText = "Fifa main files appear to be read-only."
                 myText &= vbNewLine & "Check file's attributes and make all writable"
                 myText &= vbNewLine & "or application shall not apply any changes."
             Case 55 'Errore importazione file bh alla prima installazione
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error installing " & InfoString & "."
                 myText = "Application was unable to complete work."
                 myText &= vbNewLine & "First run regeneration procedure"
                 myText &= vbNewLine & "and then try to execute program again. "
             Case 56 'Errore in fase di eliminazione referenza big file
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error deleting reference from big file."
                 myText = "Application was unable to complete work."
                 myText &= vbNewLine & "First run regeneration procedure"
                 myText &= vbNewLine & "and then try to execute program again. "
             'Errori gestione file Kit 60-69
             Case 60 'Errore lettura file
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error reading " & InfoString & "."
                 myText = "The file you tried to open seems to be"
                 myText &= vbNewLine & "corrupted or occuped by another process."
                 myText &= vbNewLine & "Can't perform operation."
             Case 61 'File kit non valido
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error loading " & InfoString & "."
                 myText = "The file you tried to open is not a Fifa11"
                 myText &= vbNewLine & "kit file or has a wrong size."
                 myText &= vbNewLine & "Can't perform operation."
             Case 62 'Salvataggio immagine con dimensioni errate
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error saving " & InfoString & "."
                 myText = "Loaded image has a wrong size."
                 myText &= vbNewLine & "Can't save it as Fifa11 kit file."
             Case 63 'Conferma salvataggio immagine non conforme
-                myDialog = 5
+                myDialog = i68MsgBox.DialogStyle.WarningQuestion
                 myTitle = "Image issue detected."
                 myText = "Loaded image has a wrong size"
                 myText &= vbNewLine & "to be saved as Fifa11 kit file."
                 myText &= vbNewLine & "Proceed anywhere?"
             Case 64 'Nota su salvataggio RX3
-                myDialog = 0
+                myDialog = i68MsgBox.DialogStyle.Information
                 myTitle = "Note."
                 myText = "This option simply allow you to save image"
                 myText &= vbNewLine & "as RX3 file. You can import kit"
                 myText &= vbNewLine & "to the game pressing the Patch Button."
             Case 65, 66, 67, 68
             Case 69 'Nessuna immagine caricata
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "No graphic loaded."
                 myText = "Can't save nothing!"
             'Errori di generici gestiti 70-89
             Case 70 'Eccezione non gestita in lettura file generici
-                myDialog = 1
+                myDialog = i68MsgBox.DialogStyle.Warning
                 myTitle = "Error loading data."
                 myText = "The file you tried to open"
                 myText &= vbNewLine & "seems to be corrupted or incompatible."
                 myText &= vbNewLine & "Can't perform operation."
             Case 71 'fifa.db corrotto o non compatibile
-                myDialog = 1
+                myDialog = i68MsgBox.DialogStyle.Warning
                 myTitle = "Error loading data."
                 myText = "The database you tried to open"
                 myText &= vbNewLine & "seems to be corrupted or incompatible."
                 myText &= vbNewLine & "Can't perform operation."
             Case 72 'Eccezione non gestita in scrittura file generici
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error saving data."
                 myText = "An unmanaged error occured:"
                 myText &= vbNewLine & "could be a generic violation of data integrity."
                 myText &= vbNewLine & "Verify your changes and retry, data was unsaved."
             Case 73 'Errore scrittura file generici da disco
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Error saving data."
                 myText = "A problem occured during operation:"
                 myText &= vbNewLine & "could be a generic output error."
                 myText &= vbNewLine & "Verify that the destination file wasn't read only or still open."
             Case 74 'Ricevuto restore, chiedi conferma
-                myDialog = 4
+                myDialog = i68MsgBox.DialogStyle.Question
                 myTitle = "Restore DB command received."
                 myText = "Your current db will be overwritten"
                 myText &= vbNewLine & "with the AgeTrasformer backup copy, continue?"
             Case 75 'File fifa.db.i68AT mancante
-                myDialog = 2
+                myDialog = i68MsgBox.DialogStyle.ErrorWithButtons
                 myTitle = "Backup file not found."
                 myText = "If you have already used AgeTrasformer"
                 myText &= vbNewLine & "check if you have not deleted or moved"
                 myText &= vbNewLine & "'fifa.db.i68AT'. Can't perform operation."
             Case 76, 77, 78, 79
             Case 90
-                myDialog = 0
+                myDialog = i68MsgBox.DialogStyle.Information
                 myTitle = "Rocky's error..."
                 myText = "If you chose a ZERO spread..."
                 myText &= vbNewLine & "what ever we do?"
