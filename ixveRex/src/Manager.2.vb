@@ -74,9 +74,18 @@ Partial Public Class Manager
         Dim myRX3File As New ralsaRio.RX3File
         Dim mySource As Image = Nothing
         Dim myTexture As Integer
+        Dim myKitType As Integer = myKit.KitID
+        Dim myTeamIndex As Integer = lboxTeams.SelectedIndex
 
         ' Selecting the team and kit type loads that kit, which the image then goes into.
         If snAutomateTeamIdentification = True Then IndividuaKit(FileName)
+        ' With the team already selected, the type from the name is chosen in the type box, which loads that
+        ' kit; a type the team lacks gives Home Kit, as on a change of team.
+        If lboxTeams.SelectedIndex = myTeamIndex And myKit.KitID <> myKitType And cbTypes.Items.Count > 0 Then
+            Dim myNewKitType As Integer = myKit.KitID
+            myKit.KitID = myKitType
+            cbTypes.SelectedIndex = If(myNewKitType < cbTypes.Items.Count, myNewKitType, ralsaRio.FifaKit.KitTypes.Home)
+        End If
         Try
             If IO.Path.GetExtension(FileName).ToLower = ".rx3" Then
                 myRX3File.FileName = FileName

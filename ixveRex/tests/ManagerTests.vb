@@ -110,6 +110,13 @@ Public Class ManagerTests
             form.CaricaFileKit(saved)
             Assert.Equal(saved, form.myKit.RX3File.FileName)
             Assert.Equal(Color.Magenta.ToArgb, Pixel(form.myKit.RX3File, 4).ToArgb)
+
+            ' A kit type in the name, with its team already selected, loads that kit for the image.
+            Teams(form).SelectedItem = "City"
+            form.CaricaFileKit(Png(form.myKit.SizeShirt, Color.Blue, "City_Away.png"))
+            Assert.Equal("Away Kit", Find(Of ComboBox)(form, "cbTypes").Text)
+            Assert.EndsWith("kit_45_1_0.rx3", form.myKit.FileName)
+            Assert.Equal(Color.Blue.ToArgb, Pixel(form.myKit.RX3File, 1).ToArgb)
         End Using
     End Sub
 
